@@ -15,9 +15,8 @@ Public Class Class_many
     Public Sub New()
         Dim appname As String
         appname = System.Reflection.Assembly.GetExecutingAssembly.Location
-        ' Cuts the path at its last backslash to keep the folder without a trailing separator,
-        ' e.g. "C:\lib\Many.dll" gives "C:\lib".
-        path_app_many = Left(appname, appname.LastIndexOf("\"))
+        ' Keeps the folder without a trailing separator, e.g. "C:\lib\Many.dll" gives "C:\lib".
+        path_app_many = System.IO.Path.GetDirectoryName(appname)
         path_app_many_html = path_app_many & "\app-many.html"
     End Sub
 

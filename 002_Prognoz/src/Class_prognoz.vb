@@ -23,7 +23,7 @@ Public Class Class_prognoz
         Dim PathAssembly As String = System.Reflection.Assembly.GetExecutingAssembly().Location
         ' Keeps the folder without the trailing backslash, e.g. "C:\app\Prognoz.dll" gives
         ' "C:\app" and ToPath "C:\app\prognoz.xml".
-        pathFile = Left(PathAssembly, PathAssembly.LastIndexOf("\"))
+        pathFile = System.IO.Path.GetDirectoryName(PathAssembly)
         ToPath = pathFile + "\prognoz.xml"
     End Sub
 

@@ -117,6 +117,69 @@ Partial Public Class Gauge
     ''' </summary>
     Public Event ValueChanged As ValueChangedEventHandler
 
+    Public Sub New()
+        InitializeComponent()
+        ' Starting values: a 0..100 scale over 270 degrees inside a 140 px background ring.
+        _scaleMin = 0
+        _scaleMax = 100
+        _scaleInterval = 10
+        _stepValue = 1
+        _angleRotateStart = 45
+        _bright = 255
+        _gammaCorrection = True
+        _compositingQuality = Drawing2D.CompositingQuality.HighQuality
+        _smoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        _bkGdStyle = myBkGdStyle.Style1
+        _bkGdWidth = 140
+        _bkGdHeight = 140
+        _bkGdBorderWidth = 20
+        _bkGdGrCol1 = Color.WhiteSmoke
+        _bkGdGrCol2 = Color.DimGray
+        ColorGrad1 = _bkGdGrCol1
+        ColorGrad2 = _bkGdGrCol2
+        _lightColor1 = Color.LightSkyBlue
+        _lightColor2 = Color.RoyalBlue
+        _light = True
+        _intervalLight = TimerLight.Interval
+        _countStepLight = 10
+        RecalcStepColor()
+        _scaleStyle = myScaleStyle.Style1
+        _scaleRadius = 47
+        _scaleRadius2 = 51
+        _scaleRadiusText = 52
+        _scaleSizeFont = 6
+        _scaleColor = Color.Black
+        _scaleArcWidth = 1
+        _scaleLineWidth = 1
+        _scaleNumberVisible = True
+        _scaleNumberColor = Color.Black
+        _scaleLight = True
+        _scaleLightColor = Color.Red
+        _gradientColor1 = Color.WhiteSmoke
+        _gradientColor2 = Color.Gray
+        _knobDrawContur = True
+        _knobDrawColor = Color.DimGray
+        _knobRadius = CInt(Knob.Width / 2)
+        _capRadius = 30
+        _markerWidth = 8
+        _markerHeight = 8
+        _markerPosition = 37
+        _markerColor1 = Color.White
+        _markerColor2 = Color.Red
+        _markerLight = True
+        _markerLightColor1 = Color.Yellow
+        _markerLightColor2 = Color.Orange
+        _visibleLabel = True
+        _fontLabel = Label.Font
+        _foreColorLabel = Label.ForeColor
+        _backColorLabel = Label.BackColor
+        fontSizeLabel = Label.Font.Size
+        KoefSizeFont = Me.Width / 150
+        ValueToAngle()
+        TargetAngle = CurrentAngle
+        Label.Text = _value.ToString
+    End Sub
+
     <DisplayName("VisibleLabel"), Category("Label"), Description("Отображение")> _
     Public Property VisibleLabel() As Boolean
         Get
@@ -164,14 +227,14 @@ Partial Public Class Gauge
     <Category("Label"), Description("Координаты левого верхнего угла"), DisplayName("LocationLabel")> _
     Public ReadOnly Property LocationLabel() As System.Drawing.Point
         Get
-            Return _locationLabel
+            Return Label.Location
         End Get
     End Property
 
     <Category("Label"), Description("Размеры"), DisplayName("SizeLabel")> _
     Public ReadOnly Property SizeLabel() As System.Drawing.Size
         Get
-            Return _sizeLabel
+            Return Label.Size
         End Get
     End Property
 
@@ -876,10 +939,10 @@ Partial Public Class Gauge
         g.CompositingQuality = _compositingQuality
         g.SmoothingMode = _smoothingMode
     End Sub
-    Private Sub Knob_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Knob_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Knob.MouseEnter
         If MouseDownMe = False Then InitKnob()
     End Sub
-    Private Sub Gauge_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Gauge_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' Keeps the control square. Setting Height or Width here raises SizeChanged again, and the
         ' second pass finds the sides equal.
         If Me.Width <> Me.Height Then
@@ -891,10 +954,12 @@ Partial Public Class Gauge
         End If
 
         If MouseDownMe = False Then InitKnob()
+        ' Fonts follow the size the control was drawn for, 150 px.
+        KoefSizeFont = Me.Width / 150
 
-        create_Gauge()
+        create_Gauge(Me.CreateGraphics())
     End Sub
-    Private Sub Gauge_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Gauge_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
         ' Draws the background first, then the scale on top.
         create_Gauge(e.Graphics)
@@ -1209,6 +1274,91 @@ Partial Public Class Gauge
         Catch ex As System.Exception
         End Try
     End Sub
+    ''' <summary>
+    ''' Draws the knob in the Knob box: the body, the cap over it (KnobVisibleStyle chooses which
+    ''' show) and the marker, turned to CurrentAngle clockwise from the bottom.
+    ''' </summary>
+    Private Sub create_Knob(ByVal g As Graphics)
+        SetGraphicsMode(g)
+        Dim cenX As Single = CSng(Knob.Width / 2)
+        Dim cenY As Single = CSng(Knob.Height / 2)
+
+        If KnobVisibleStyle <> myKnobVisibleStyle.Cap Then
+            Dim body As New GraphicsPath
+            body.AddEllipse(cenX - KnobRadius, cenY - KnobRadius, KnobRadius * 2 - 1, KnobRadius * 2 - 1)
+            g.FillPath(KnobBrush(body, KnobGradientStyle, GradientColor1, GradientColor2), body)
+            If KnobStyle = myKnobStyle.Style1 Then
+                ' A bevelled rim: a ring a sixth of the radius wide with the gradient reversed.
+                Dim rim As New GraphicsPath
+                Dim w As Single = CSng(KnobRadius / 6)
+                rim.AddEllipse(cenX - KnobRadius, cenY - KnobRadius, KnobRadius * 2 - 1, KnobRadius * 2 - 1)
+                rim.AddEllipse(cenX - KnobRadius + w, cenY - KnobRadius + w, KnobRadius * 2 - 1 - w * 2, KnobRadius * 2 - 1 - w * 2)
+                g.FillPath(KnobBrush(rim, KnobGradientStyle, GradientColor2, GradientColor1), rim)
+            End If
+            If KnobDrawContur Then g.DrawPath(New Pen(KnobDrawColor), body)
+        End If
+
+        If KnobVisibleStyle <> myKnobVisibleStyle.Knob Then
+            Dim cap As New GraphicsPath
+            cap.AddEllipse(cenX - CapRadius, cenY - CapRadius, CapRadius * 2, CapRadius * 2)
+            g.FillPath(KnobBrush(cap, CapGradientStyle, GradientColor2, GradientColor1), cap)
+            Dim shine As New SolidBrush(Color.FromArgb(90, Color.White))
+            If CapReflection = myCapReflection.Blik Then
+                g.FillEllipse(shine, cenX - CSng(CapRadius / 2), cenY - CapRadius * 0.8F, CapRadius * 0.6F, CapRadius * 0.4F)
+            Else
+                g.DrawEllipse(New Pen(shine, 2), cenX - CapRadius + 3, cenY - CapRadius + 3, CapRadius * 2 - 6, CapRadius * 2 - 6)
+            End If
+            If KnobDrawContur And KnobVisibleStyle = myKnobVisibleStyle.Cap Then g.DrawPath(New Pen(KnobDrawColor), cap)
+        End If
+
+        ' The marker is laid out straight below the centre and then turned about the centre.
+        Dim mX As Single = cenX
+        Dim mY As Single = cenY + MarkerPosition
+        Dim halfW As Single = CSng(MarkerWidth / 2)
+        Dim halfH As Single = CSng(MarkerHeight / 2)
+        Dim marker As New GraphicsPath
+        Select Case MarkerStyle
+            Case myMarkerStyle.Circle
+                marker.AddEllipse(mX - halfW, mY - halfH, MarkerWidth, MarkerHeight)
+            Case myMarkerStyle.Diamond
+                marker.AddPolygon(New PointF() {New PointF(mX, mY - halfH), New PointF(mX + halfW, mY), New PointF(mX, mY + halfH), New PointF(mX - halfW, mY)})
+            Case myMarkerStyle.Style1
+                marker.AddRectangle(New RectangleF(mX - halfW, mY - halfH, MarkerWidth, MarkerHeight))
+        End Select
+        Dim turn As New Matrix
+        turn.RotateAt(CurrentAngle, New PointF(cenX, cenY))
+        marker.Transform(turn)
+        If MarkerLight And CtrlFocus Then
+            g.FillPath(KnobBrush(marker, MarkerGradientStyle, MarkerLightColor1, MarkerLightColor2), marker)
+        Else
+            g.FillPath(KnobBrush(marker, MarkerGradientStyle, MarkerColor1, MarkerColor2), marker)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A brush over the bounds of the path: Center runs from color1 in the middle to color2 at the
+    ''' edge, Horizontal and Vertical run from color1 to color2, GradationsGray runs between the
+    ''' grey tones of the two colours.
+    ''' </summary>
+    Private Function KnobBrush(ByVal path As GraphicsPath, ByVal style As myGradientStyle, ByVal color1 As Color, ByVal color2 As Color) As Brush
+        Dim bounds As RectangleF = path.GetBounds()
+        Select Case style
+            Case myGradientStyle.Center
+                Dim pgb As New PathGradientBrush(path)
+                pgb.CenterColor = color1
+                pgb.SurroundColors = New Color() {color2}
+                Return pgb
+            Case myGradientStyle.Horizontal
+                Return New LinearGradientBrush(bounds, color1, color2, LinearGradientMode.Horizontal)
+            Case myGradientStyle.Vertical
+                Return New LinearGradientBrush(bounds, color1, color2, LinearGradientMode.Vertical)
+            Case Else
+                Dim grey1 As Integer = CInt(color1.GetBrightness() * 255)
+                Dim grey2 As Integer = CInt(color2.GetBrightness() * 255)
+                Return New LinearGradientBrush(bounds, Color.FromArgb(grey1, grey1, grey1), Color.FromArgb(grey2, grey2, grey2), LinearGradientMode.ForwardDiagonal)
+        End Select
+    End Function
+
     Private Sub Knob_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Knob.Paint
         Dim g As Graphics = e.Graphics
         create_Knob(g)

@@ -168,6 +168,22 @@ Public Class LedScreenMulticolor
         boardLedScreen.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' Puts the centre of each of the 16x16 cells into colorsActiveEdit, j across and i down, and
+    ''' makes the cell's size the largest LED size.
+    ''' </summary>
+    Private Sub CalculateLedPositions()
+        Dim cellWidth As Double = CDbl(boardLedScreen.Width - 1) / 16
+        Dim cellHeight As Double = CDbl(boardLedScreen.Height - 1) / 16
+        For i As Integer = 0 To 15
+            For j As Integer = 0 To 15
+                colorsActiveEdit(i, j) = New System.Drawing.PointF(CSng(cellWidth * (j + 0.5)), CSng(cellHeight * (i + 0.5)))
+            Next
+        Next
+        maxWidthLed = cellWidth
+        maxHeightLed = cellHeight
+    End Sub
+
     Private Sub LEDScreen_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles boardLedScreen.MouseLeave
         ' Repaint only if an outline was drawn, to erase it.
         If myGraphicsPath IsNot Nothing Then
@@ -780,6 +796,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
             ' GetPixel returns a Win32 COLORREF laid out as 0x00BBGGRR, so FromWin32 is needed to
             ' turn it into a Color.
             Dim c As System.Drawing.Color = System.Drawing.ColorTranslator.FromWin32(LedScreenMulticolor.GetPixel(CInt(hDC), x, y))
+            g.ReleaseHdc(hDC)
             ' Hover stores the cell's model colour in oldColorsPoint. When it is set, it replaces
             ' the screen pixel, which may show the highlight stroke and not the LED colour.
             If EditLedScreen And (oldColorsPoint <> Nothing) Then

@@ -53,10 +53,18 @@ Friend Module EnumExtensions
         End Function
 
     End Class
+
+    ''' <summary>
+    ''' The component's own property descriptor of that name, so a change made through it goes
+    ''' through the designer.
+    ''' </summary>
+    Public Function GetPropertyByName(ByVal component As Object, ByVal name As String) As PropertyDescriptor
+        Return TypeDescriptor.GetProperties(component)(name)
+    End Function
 End Module
 #End Region
 
-Friend NotInheritable Class LedDesignerActions
+Friend NotInheritable Class LedActionList
     Inherits System.ComponentModel.Design.DesignerActionList
 
     Dim myComponent As Led
