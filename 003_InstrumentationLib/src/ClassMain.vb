@@ -26,7 +26,7 @@ Public Class ClassMain
         End Sub
 
         ''' <summary>
-        ''' Each setter repaints Ctrl. Defaults are HighQuality, HighQuality and True, which match
+        ''' Each setter repaints Ctrl, when there is one. Defaults are HighQuality, HighQuality and True, which match
         ''' the DefaultValue attributes below.
         ''' </summary>
         Public Sub New(ByVal Ctrl As Control, _
@@ -53,7 +53,7 @@ Public Class ClassMain
             Set(ByVal Value As System.Drawing.Drawing2D.CompositingQuality)
                 _CompositingQuality = Value
                 ' Refresh repaints at once, unlike the Invalidate calls in _CheckBox.
-                m_ctrl.Refresh()
+                If m_ctrl IsNot Nothing Then m_ctrl.Refresh()
             End Set
         End Property
         ''' <summary>
@@ -71,7 +71,7 @@ Public Class ClassMain
             End Get
             Set(ByVal Value As System.Drawing.Drawing2D.SmoothingMode)
                 _SmoothingMode = Value
-                m_ctrl.Refresh()
+                If m_ctrl IsNot Nothing Then m_ctrl.Refresh()
             End Set
         End Property
         ''' <summary>
@@ -89,7 +89,7 @@ Public Class ClassMain
             End Get
             Set(ByVal Value As Boolean)
                 _GammaCorrection = Value
-                m_ctrl.Refresh()
+                If m_ctrl IsNot Nothing Then m_ctrl.Refresh()
             End Set
         End Property
         Private _CompositingQuality As System.Drawing.Drawing2D.CompositingQuality

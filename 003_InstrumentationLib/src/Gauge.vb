@@ -118,8 +118,8 @@ Partial Public Class Gauge
     Public Event ValueChanged As ValueChangedEventHandler
 
     Public Sub New()
-        InitializeComponent()
-        ' Starting values: a 0..100 scale over 270 degrees inside a 140 px background ring.
+        ' Starting values: a 0..100 scale over 270 degrees inside a 140 px background ring. They
+        ' come first, as the layout in InitializeComponent may already resize the control.
         _scaleMin = 0
         _scaleMax = 100
         _scaleInterval = 10
@@ -133,20 +133,19 @@ Partial Public Class Gauge
         _bkGdWidth = 140
         _bkGdHeight = 140
         _bkGdBorderWidth = 20
-        _bkGdGrCol1 = Color.WhiteSmoke
-        _bkGdGrCol2 = Color.DimGray
+        _bkGdGrCol1 = Color.White
+        _bkGdGrCol2 = Color.Silver
         ColorGrad1 = _bkGdGrCol1
         ColorGrad2 = _bkGdGrCol2
         _lightColor1 = Color.LightSkyBlue
         _lightColor2 = Color.RoyalBlue
         _light = True
-        _intervalLight = TimerLight.Interval
         _countStepLight = 10
         RecalcStepColor()
         _scaleStyle = myScaleStyle.Style1
-        _scaleRadius = 47
-        _scaleRadius2 = 51
-        _scaleRadiusText = 52
+        _scaleRadius = 54
+        _scaleRadius2 = 58
+        _scaleRadiusText = 60
         _scaleSizeFont = 6
         _scaleColor = Color.Black
         _scaleArcWidth = 1
@@ -159,7 +158,6 @@ Partial Public Class Gauge
         _gradientColor2 = Color.Gray
         _knobDrawContur = True
         _knobDrawColor = Color.DimGray
-        _knobRadius = CInt(Knob.Width / 2)
         _capRadius = 30
         _markerWidth = 8
         _markerHeight = 8
@@ -169,6 +167,10 @@ Partial Public Class Gauge
         _markerLight = True
         _markerLightColor1 = Color.Yellow
         _markerLightColor2 = Color.Orange
+        InitializeComponent()
+        _intervalLight = TimerLight.Interval
+        _knobRadius = CInt(Knob.Width / 2)
+        Knob.BackColor = Color.Transparent
         _visibleLabel = True
         _fontLabel = Label.Font
         _foreColorLabel = Label.ForeColor
@@ -1454,7 +1456,7 @@ Partial Public Class Gauge
         If Math.Abs(TargetAngle - CurrentAngle) > 180 And Mode = False Then
             CurrentAngle = TargetAngle
         ElseIf Math.Abs(TargetAngle - CurrentAngle) < 180 Or Mode = True Then
-            If CurrentAngle < 360 - AngleRotateStart And CurrentAngle > AngleRotateStart Then
+            If CurrentAngle <= 360 - AngleRotateStart And CurrentAngle >= AngleRotateStart Then
                 Knob.Invalidate()
                 Knob.Update()
                 Dim d As Integer = 0
@@ -1496,6 +1498,8 @@ Partial Public Class Gauge
 
             End If
         End If
+        ' The next drag step is checked against where the knob is now.
+        TargetAngle = CurrentAngle
         ' The Value setter skips the label while MousePos is True, so the label is refreshed here
         ' on every move.
         Label.Text = _value.ToString

@@ -1305,6 +1305,21 @@ Imports System.CodeDom
 
         Dim r1, g1, b1, r2, g2, b2 As Object
 
+        ' A slow move from Track_Click: zStep pixels a tick towards MyY, at most zSpeed ticks, and
+        ' Value follows the regulator's place.
+        If zSpeed > 0 Then
+            zSpeed -= 1
+            Dim regY As Integer = Regulator.Location.Y
+            If zSpeed = 0 Or Math.Abs(MyY - regY) <= zStep Then
+                regY = MyY
+                zSpeed = 0
+            Else
+                regY += zStep * Math.Sign(MyY - regY)
+            End If
+            Regulator.Location = New Point(Regulator.Location.X, regY)
+            Regulator_edit(regY)
+        End If
+
         ' Going up fades from the gradient colors toward the light colors, one step per tick,
         ' until zCountStep reaches CountStepLight. Going down walks it back to 0. The resulting
         ' colors are opaque; only the Center style reapplies Bright as alpha.
@@ -1340,7 +1355,6 @@ Imports System.CodeDom
                 ' A move after a finished glow re-enables the timer, and its first tick stops it
                 ' again because the count is already at the limit.
                 arrow = String.Empty
-                LightTimer.Enabled = False
 
             End If
 
@@ -1379,11 +1393,13 @@ Imports System.CodeDom
             Else
 
                 arrow = String.Empty
-                LightTimer.Enabled = False
 
             End If
 
         End If
+
+        ' The timer stays on until both the fade and the move are done.
+        If arrow = String.Empty And zSpeed = 0 Then LightTimer.Enabled = False
 
     End Sub
 
