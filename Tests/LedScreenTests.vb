@@ -75,8 +75,9 @@ Public Class LedScreenTests
             ClickAt(screen, 15, 15)
             Assert.Equal(Color.Red, screen.ActiveColorPaint)
             Assert.Equal(Color.Red, Cell(screen, 1, 1))
-            Raise(Board(screen), "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 25, 15, 0))
-            Raise(Board(screen), "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 15, 15, 0))
+            ' A drag, as Mono reports it: the button's click count comes with each move.
+            Raise(Board(screen), "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 1, 25, 15, 0))
+            Raise(Board(screen), "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 1, 15, 15, 0))
             Assert.Equal(Color.Red, Cell(screen, 1, 2))
             Assert.Equal(Color.Red, Cell(screen, 1, 1))
             Assert.Equal(Color.Red, screen.ActiveColorPaint)

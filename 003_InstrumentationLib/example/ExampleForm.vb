@@ -13,15 +13,15 @@ Public Class ExampleForm
 
     Public Sub New()
         Me.Text = "InstrumentationLib"
-        Me.ClientSize = New Size(380, 510)
+        Me.ClientSize = New Size(400, 560)
         Led1.Location = New Point(12, 12)
         CheckBox1.Location = New Point(54, 12)
         Gauge1.Location = New Point(166, 12)
-        Slider1.Location = New Point(330, 12)
+        Slider1.Location = New Point(350, 12)
         LedScreenMulticolor1.Name = "LedScreenMulticolor1"
-        LedScreenMulticolor1.Location = New Point(12, 176)
+        LedScreenMulticolor1.Location = New Point(12, 200)
         LedScreenEditorMulticolor1.LedScreenName = "LedScreenMulticolor1"
-        LedScreenEditorMulticolor1.Location = New Point(12, 406)
+        LedScreenEditorMulticolor1.Location = New Point(12, 450)
         Me.Controls.AddRange(New Control() {Led1, CheckBox1, Gauge1, Slider1, LedScreenMulticolor1, LedScreenEditorMulticolor1})
     End Sub
 End Class

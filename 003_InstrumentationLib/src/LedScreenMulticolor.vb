@@ -674,10 +674,11 @@ Public Property BackColorLedScreen() As System.Drawing.Color
     ''' Подсветка текущего элемента
     ''' </summary>
     Private Sub LEDScreen_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles boardLedScreen.MouseMove
-        ' During a left-button drag, Clicks is 0, so the paint overload runs without colour
-        ' cycling. Otherwise the move only updates the hover highlight.
-        If (e.Clicks = 0) And (e.Button = Windows.Forms.MouseButtons.Left) Then
-            LEDScreen_MouseMove2(e.X, e.Y, e.Clicks)
+        ' During a left-button drag the paint overload runs with no clicks, so without colour
+        ' cycling (Mono reports the button's click count on moves too). Otherwise the move only
+        ' updates the hover highlight.
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            LEDScreen_MouseMove2(e.X, e.Y, 0)
         Else
             LEDScreen_MouseMove2(e.X, e.Y)
         End If
