@@ -26,8 +26,8 @@ Public Class ClassMain
         End Sub
 
         ''' <summary>
-        ''' Each setter repaints Ctrl, when there is one. Defaults are HighQuality, HighQuality and True, which match
-        ''' the DefaultValue attributes below.
+        ''' Each setter repaints Ctrl, when there is one. Defaults are HighQuality, HighQuality and
+        ''' True, which match the DefaultValue attributes below.
         ''' </summary>
         Public Sub New(ByVal Ctrl As Control, _
         Optional ByVal CompositingQualityValue As System.Drawing.Drawing2D.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality, _
