@@ -228,6 +228,11 @@ Public Class LedScreenTests
             Assert.Equal(Color.Red, Cell(screen, 0, 1))
             Assert.False(redo.Enabled)
             Assert.True(undo.Enabled)
+            undo.PerformClick()
+            Draw(screen, 5, 5, Color.Lime)
+            Assert.False(redo.Enabled)
+            redo.PerformClick()
+            Assert.Equal(Color.Lime, Cell(screen, 5, 5))
         End Using
     End Sub
 

@@ -20,6 +20,7 @@ Public Class ExampleForm
         Slider1.Location = New Point(350, 12)
         LedScreenMulticolor1.Name = "LedScreenMulticolor1"
         LedScreenMulticolor1.Location = New Point(12, 200)
+        LedScreenMulticolor1.LedScreenColor = Color.Gray
         LedScreenEditorMulticolor1.LedScreenName = "LedScreenMulticolor1"
         LedScreenEditorMulticolor1.Location = New Point(12, 450)
         Me.Controls.AddRange(New Control() {Led1, CheckBox1, Gauge1, Slider1, LedScreenMulticolor1, LedScreenEditorMulticolor1})

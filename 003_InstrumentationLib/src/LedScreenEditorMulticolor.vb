@@ -197,6 +197,7 @@ Public Class LedScreenEditorMulticolor
                 ' change this snapshot.
                 Un(UBound(Un)) = myLedScreen.LedColors.Clone()
                 PozUm = UBound(Un)
+                BtnRedo.Enabled = False
                 If PozUm > 0 Then
                     BtnUndo.Enabled = True
                     PozUm = UBound(Un)
