@@ -14,7 +14,7 @@ Public Class ControlsTests
     End Function
 
     Private Shared Sub ClickTrack(ByVal slider As Slider, ByVal y As Integer)
-        Raise(Track(slider), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, y, 0))
+        Raise(Track(slider), "OnMouseMove", Hover(10, y))
         Raise(Track(slider), "OnClick", EventArgs.Empty)
     End Sub
 
@@ -37,7 +37,7 @@ Public Class ControlsTests
             Assert.True(Pump(Function() slider.Value = 10 And Regulator(slider).Top = Bottom(slider)))
             Assert.True(changes >= 5)
             ' A move over the track afterwards starts no move of its own.
-            Raise(Track(slider), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, 20, 0))
+            Raise(Track(slider), "OnMouseMove", Hover(10, 20))
             Pump(Function() False)
             Assert.Equal(10, slider.Value)
         End Using
@@ -87,7 +87,7 @@ Public Class ControlsTests
             slider.StepValue = 0
             Assert.Equal(1, slider.StepValue)
             slider.StepValue = 3
-            Raise(Track(slider), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, 10, 0))
+            Raise(Track(slider), "OnMouseMove", Hover(10, 10))
             Raise(Track(slider), "OnMouseWheel", Mouse(10, 10, 0, -120))
             Assert.Equal(8, slider.Value)
             Raise(Track(slider), "OnMouseWheel", Mouse(10, 10, 0, 120))

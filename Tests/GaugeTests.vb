@@ -91,7 +91,7 @@ Public Class GaugeTests
     Public Sub TheWheelOverTheKnobMovesOneStep()
         Dim gauge As New Gauge() With {.StepValue = 5, .Value = 50}
         Using Host(gauge)
-            Raise(Knob(gauge), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, 10, 0))
+            Raise(Knob(gauge), "OnMouseMove", Hover(10, 10))
             Raise(Knob(gauge), "OnMouseWheel", Mouse(10, 10, 0, 120))
             Assert.Equal(55.0, gauge.Value)
             Raise(Knob(gauge), "OnMouseWheel", Mouse(10, 10, 0, -360))
@@ -106,7 +106,7 @@ Public Class GaugeTests
     Public Sub TheRingGlowsWhileThePointerIsOverTheKnobAndFadesBack()
         Dim gauge As New Gauge()
         Using Host(gauge)
-            Raise(Knob(gauge), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, 10, 0))
+            Raise(Knob(gauge), "OnMouseMove", Hover(10, 10))
             Assert.True(Pump(Function() Field(Of Color)(gauge, "ColorGrad1").ToArgb() = gauge.LightColor1.ToArgb()))
             Raise(Knob(gauge), "OnMouseLeave", EventArgs.Empty)
             Assert.True(Pump(Function() Field(Of Color)(gauge, "ColorGrad1").ToArgb() = gauge.BkGdGrCol1.ToArgb()))

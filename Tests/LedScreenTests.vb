@@ -71,7 +71,7 @@ Public Class LedScreenTests
         Dim screen As LedScreenMulticolor = NewScreen()
         Using Host(screen)
             Draw(screen)
-            Raise(Board(screen), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 15, 15, 0))
+            Raise(Board(screen), "OnMouseMove", Hover(15, 15))
             ClickAt(screen, 15, 15)
             Assert.Equal(Color.Red, screen.ActiveColorPaint)
             Assert.Equal(Color.Red, Cell(screen, 1, 1))
@@ -84,7 +84,7 @@ Public Class LedScreenTests
             ' White wraps round to Gray.
             screen.ActiveColorPaint = screen.Color8
             Draw(screen, 0, 0, Color.White)
-            Raise(Board(screen), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0))
+            Raise(Board(screen), "OnMouseMove", Hover(5, 5))
             ClickAt(screen, 5, 5)
             Assert.Equal(Color.Gray, screen.ActiveColorPaint)
         End Using

@@ -36,6 +36,13 @@ Friend Module Ui
     End Function
 
     ''' <summary>
+    ''' The pointer moving over a control with no button held.
+    ''' </summary>
+    Friend Function Hover(ByVal x As Integer, ByVal y As Integer) As MouseEventArgs
+        Return New MouseEventArgs(MouseButtons.None, 0, x, y, 0)
+    End Function
+
+    ''' <summary>
     ''' A shown form that holds the controls, as a program places them.
     ''' </summary>
     Friend Function Host(ByVal ParamArray controls() As Control) As Form
