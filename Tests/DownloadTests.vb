@@ -114,11 +114,18 @@ Public Class DownloadTests
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ru-RU")
         Try
             Dim page As String = Path.Combine(server.Folder, "index.html")
-            File.WriteAllText(page, "<img src=""a.png""><span id=""many_sum"">5</span>")
+            ' Each field once, in the order the steps take them; a repeated pattern takes the next.
+            File.WriteAllText(page, "<img src=""a""><span id=""many_sum"">b</span><i title=""c"" x='title:""d""'></i>" &
+                "<a href=""/e"">e</a><img src=""f""><img src=""g""><span class=""h"" rider=""i""><i title=""j""></i><i title=""k""></i></span>" &
+                "<td class=""source"">l</td><td class=""source"">m</td><td class=""result-many"">&nbsp;n</td><td class=""source"">o</td>" &
+                "<td class=""result-many"">p</td><td class=""source"">q</td><td class=""source"">r</td><td class=""source"">s</td>" &
+                "<td class=""result-many"">&nbsp;t</td><td class=""source"">u</td><td class=""result-many"">&nbsp;v</td><i x='title::""w""'></i>" &
+                "<td class=""source"">x</td><td class=""result-many"">y</td><td class=""text-gray"">z</td><td class=""result-many"">A</td>" &
+                "<td class=""source"">B</td><td class=""result-many"">C</td><td class=""text-gray"">D</td><td class=""result-many"">E</td>" &
+                "<td class=""source"">F</td><td class=""result-many"">G</td><span class=""wood"">H</span><span class=""game-status"">I</span>")
             Dim many As New Many_ru.Class_many()
-            Dim line As String = many.Get_many()
-            Assert.StartsWith(Date.Today.ToString("dd.MM.yyyy") & "<::>;</span>::>;;http://", line)
-            Assert.EndsWith(";</span>::></span>::></span>::></span>::></span>::></span>::></span>::>", line)
+            Assert.Equal(Date.Today.ToString("dd.MM.yyyy") & "<::>a;b</span>::>c;d;http://best.ligastavok.ru/e;f;g;h;i;j;k;l;m;n;o;p;q;r;s;t;u;v;w;x;y;z;A;B;" &
+                         "C</span>::>D</span>::>E</span>::>F</span>::>G</span>::>H</span>::>I</span>::>", many.Get_many())
             Assert.False(File.Exists(Beside(GetType(Many_ru.Class_many), "app-many.html")))
             File.Delete(page)
             Assert.Equal("<span>н/д</span>", many.Get_many())

@@ -73,152 +73,153 @@ Public Class Class_many
             ' positions follow the order of these steps, so inserting or reordering a step shifts
             ' every later field.
             g = Today + "<::>"
-            [old] = "<img src="""
-            ' Each match scans from the start of the page, so a pattern that repeats finds the
-            ' same first occurrence every time.
+            [old] = "<img src=""([^""]*)"
+            ' Each pattern's group takes the value after it, up to the closing quote or the next
+            ' tag. Every later match scans on from the end of the one before, so a pattern that
+            ' repeats finds its next occurrence.
             r = Regex.Match(CStr(fileReader), [old])
-            ' With no match or no group 1, Groups(1) gives an empty string instead of throwing, so
-            ' the field stays blank and the line keeps its shape.
+            ' With no match, Groups(1) gives an empty string instead of throwing, so the field
+            ' stays blank and the line keeps its shape.
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "<span id=""many_sum"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "<span id=""many_sum"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + "</span>::>"
-            [old] = "title="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "title=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "title:"""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "title:""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "<a href="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "<a href=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & "http://best.ligastavok.ru" + finalString + ";"
-            [old] = "<img src="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "<img src=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "<img src="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "<img src=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "<span class="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "<span class=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "rider="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "rider=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "title="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "title=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "title="""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "title=""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
-            finalString = r.Groups(1).ToString
-            g = g & finalString + ";"
-
-            [old] = """result-many"">&nbsp;"
-            r = Regex.Match(CStr(fileReader), [old])
-            finalString = r.Groups(1).ToString
-            g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
-            finalString = r.Groups(1).ToString
-            g = g & finalString + ";"
-            [old] = """result-many"">"
-            r = Regex.Match(CStr(fileReader), [old])
-            finalString = r.Groups(1).ToString
-            g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
-            finalString = r.Groups(1).ToString
-            g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
 
+            [old] = """result-many"">&nbsp;([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
+            finalString = r.Groups(1).ToString
+            g = g & finalString + ";"
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
+            finalString = r.Groups(1).ToString
+            g = g & finalString + ";"
+            [old] = """result-many"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
+            finalString = r.Groups(1).ToString
+            g = g & finalString + ";"
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
+            finalString = r.Groups(1).ToString
+            g = g & finalString + ";"
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
+            finalString = r.Groups(1).ToString
+            g = g & finalString + ";"
 
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
+
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """result-many"">&nbsp;"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """result-many"">&nbsp;([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """result-many"">&nbsp;"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """result-many"">&nbsp;([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = "title::"""
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "title::""([^""]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """result-many"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """result-many"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """text-gray"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """text-gray"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """result-many"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """result-many"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + ";"
-            [old] = """result-many"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """result-many"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             ' From this step on, fields end with "</span>::>" instead of ";".
             g = g & finalString + "</span>::>"
-            [old] = """text-gray"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """text-gray"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + "</span>::>"
-            [old] = """result-many"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """result-many"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + "</span>::>"
-            [old] = """source"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """source"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + "</span>::>"
-            [old] = """result-many"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = """result-many"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + "</span>::>"
-            [old] = "<span class=""wood"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "<span class=""wood"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + "</span>::>"
-            [old] = "<span class=""game-status"">"
-            r = Regex.Match(CStr(fileReader), [old])
+            [old] = "<span class=""game-status"">([^<]*)"
+            r = New Regex([old]).Match(CStr(fileReader), r.Index + r.Length)
             finalString = r.Groups(1).ToString
             g = g & finalString + "</span>::>"
             outhtml = g.ToString()
