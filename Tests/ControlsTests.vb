@@ -126,11 +126,32 @@ Public Class ControlsTests
         Assert.Equal("HighSpeed;AntiAlias;False", converter.ConvertTo(quality, GetType(String)))
         Assert.Throws(Of ArgumentException)(Function() converter.ConvertFrom("HighSpeed;Sharp;False"))
         Dim led As New Led()
-        Using Host(led)
+        Using form As Form = Host(led)
             Dim paints As Integer = 0
             AddHandler led.Paint, Sub(sender, e) paints += 1
+            Dim descriptor As PropertyDescriptor = TypeDescriptor.GetProperties(led)("QualityPaint")
+            Assert.False(descriptor.ShouldSerializeValue(led))
             led.QualityPaint.SmoothingMode = Drawing2D.SmoothingMode.HighSpeed
             Assert.True(paints > 0)
+            ' Changed in place, it is written by the designer, and a reset brings the default back.
+            Assert.True(descriptor.ShouldSerializeValue(led))
+            descriptor.ResetValue(led)
+            Assert.Equal(Drawing2D.SmoothingMode.HighQuality, led.QualityPaint.SmoothingMode)
+            Assert.False(descriptor.ShouldSerializeValue(led))
+            ' Set from code at run time, it shows no message box: a timer closes any that opens.
+            Dim boxes As Integer = 0
+            Using closer As New Timer() With {.Interval = 300}
+                AddHandler closer.Tick, Sub(sender, e)
+                                            For Each open As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form).ToList()
+                                                boxes += 1
+                                                open.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                led.QualityPaint = quality
+            End Using
+            Assert.Equal(0, boxes)
+            Assert.Same(quality, led.QualityPaint)
         End Using
     End Sub
 

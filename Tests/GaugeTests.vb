@@ -66,6 +66,17 @@ Public Class GaugeTests
             gauge.ScaleReverse = True
             Press(gauge, Knob(gauge).Width - 1, Knob(gauge).Height \ 2)
             Assert.Equal(17.0, gauge.Value)
+            ' Reversed on 20..100: the same place is 120 - 86, and ValueChanged sees only that.
+            gauge.ScaleMin = 20
+            Dim seen As New List(Of Double)
+            AddHandler gauge.ValueChanged, Sub(sender, e) seen.Add(gauge.Value)
+            Press(gauge, Knob(gauge).Width - 1, Knob(gauge).Height \ 2)
+            Assert.Equal({34.0}, seen)
+            Raise(Knob(gauge), "OnMouseUp", Mouse(0, 0))
+            gauge.Value = 100
+            Assert.Equal(45, Field(Of Integer)(gauge, "CurrentAngle"))
+            gauge.ScaleReverse = False
+            Assert.Equal(315, Field(Of Integer)(gauge, "CurrentAngle"))
         End Using
     End Sub
 

@@ -223,6 +223,11 @@ Public Class LedScreenTests
             undo.PerformClick()
             Assert.Equal(Color.Empty, Cell(screen, 0, 0))
             Assert.False(undo.Enabled)
+            ' Editing turned off and on again keeps Undo off at the first entry.
+            screen.EditLedScreen = False
+            screen.EditLedScreen = True
+            Assert.False(undo.Enabled)
+            Assert.True(redo.Enabled)
             redo.PerformClick()
             redo.PerformClick()
             Assert.Equal(Color.Red, Cell(screen, 0, 1))

@@ -13,6 +13,8 @@ Public Class ClassCursor
 
     Declare Function GetIconInfo Lib "user32.dll" Alias "GetIconInfo" (ByVal hIcon As System.IntPtr, ByRef pIconInfo As IconInfo) As Boolean
     Declare Function CreateIconIndirect Lib "user32.dll" Alias "CreateIconIndirect" (ByRef icon As IconInfo) As IntPtr
+    Declare Function DestroyIcon Lib "user32.dll" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
+    Declare Function DeleteObject Lib "gdi32" Alias "DeleteObject" (ByVal hObject As IntPtr) As Boolean
     ''' <summary>
     ''' Keeps the bitmap's own size and replaces only the hotspot. Setting fIcon to False makes
     ''' CreateIconIndirect build a cursor rather than an icon.
@@ -20,13 +22,17 @@ Public Class ClassCursor
     Public Shared Function CreateCursorNoResize(ByVal bmp As Bitmap, ByVal xHotSpot As Integer, ByVal yHotSpot As Integer) As Cursor
         Dim ptr As IntPtr = bmp.GetHicon()
         Dim tmp As New IconInfo()
-        ' Fills tmp with the mask and colour bitmaps of the icon made from bmp, so the new cursor
-        ' reuses them.
+        ' Fills tmp with copies of the mask and colour bitmaps of the icon made from bmp. The new
+        ' cursor gets its own copies of them, so the icon and both bitmaps are freed after.
         GetIconInfo(ptr, tmp)
         tmp.xHotspot = xHotSpot
         tmp.yHotspot = yHotSpot
         tmp.fIcon = False
+        Dim icon As IntPtr = ptr
         ptr = CreateIconIndirect(tmp)
+        DestroyIcon(icon)
+        DeleteObject(tmp.hbmMask)
+        DeleteObject(tmp.hbmColor)
         Return New Cursor(ptr)
     End Function
     Public Shared Function GetCursor(ByVal str As String) As Cursor

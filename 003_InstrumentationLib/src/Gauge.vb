@@ -483,6 +483,8 @@ Partial Public Class Gauge
         End Get
         Set(ByVal value As Boolean)
             _scaleReverse = value
+            ValueToAngle()
+            TargetAngle = CurrentAngle
             Me.Refresh()
         End Set
     End Property
@@ -1469,9 +1471,11 @@ Partial Public Class Gauge
                 ' Linear map of the usable sweep onto the range. With AngleRotateStart 45,
                 ' ScaleMin 0, ScaleMax 100 and angle 180: (180 - 45) * 100 / 270 = 50. One decimal
                 ' is kept only when ScaleInterval is below 1.
-                Value = Math.Round((((CurrentAngle - AngleRotateStart) * Math.Abs(ScaleMax - ScaleMin)) / (360 - AngleRotateStart * 2)) + ScaleMin, d)
+                Dim v As Double = Math.Round((((CurrentAngle - AngleRotateStart) * Math.Abs(ScaleMax - ScaleMin)) / (360 - AngleRotateStart * 2)) + ScaleMin, d)
 
-                If ScaleReverse Then Value = ScaleMax - Value
+                ' ScaleReverse mirrors the value within the range, before Value is set once.
+                If ScaleReverse Then v = ScaleMax + ScaleMin - v
+                Value = v
             Else
                 If CurrentAngle > 360 - AngleRotateStart And Value <> ScaleMax Then
                     CurrentAngle = 360 - AngleRotateStart
@@ -1507,10 +1511,10 @@ Partial Public Class Gauge
     End Sub
 
     Private Sub ValueToAngle()
-        ' Inverse of the mapping in MovePosition. Value 50 on a 0..100 scale with AngleRotateStart
-        ' 45 gives 50 * 270 / 100 + 45 = 180. When ScaleMax equals ScaleMin the divisor is zero,
+        ' Inverse of the mapping in MovePosition, ScaleReverse included. Value 50 on a 0..100 scale
+        ' with AngleRotateStart 45 gives 50 * 270 / 100 + 45 = 180. When ScaleMax equals ScaleMin the divisor is zero,
         ' and CInt of the resulting NaN or infinity throws OverflowException.
-        CurrentAngle = CInt((_value - ScaleMin) * (360 - AngleRotateStart * 2) / Math.Abs(ScaleMax - ScaleMin) + AngleRotateStart)
+        CurrentAngle = CInt(If(ScaleReverse, ScaleMax - _value, _value - ScaleMin) * (360 - AngleRotateStart * 2) / Math.Abs(ScaleMax - ScaleMin) + AngleRotateStart)
     End Sub
 
     ''' <summary>

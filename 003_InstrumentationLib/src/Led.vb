@@ -68,10 +68,11 @@ Partial Public Class Led
 
     Private defaultQualityPaint As New ClassMain.QualityPaint(Me, CompositingQuality.HighQuality, SmoothingMode.HighQuality, True)
     ''' <summary>
-    ''' Starts as the shared default instance. ShouldSerializeQualityPaint compares against it,
+    ''' Starts as its own instance with the default settings, so edits in place leave
+    ''' defaultQualityPaint as it is. ShouldSerializeQualityPaint compares the settings with it,
     ''' so only changed settings are written by the designer.
     ''' </summary>
-    Private m_QualityPaint As ClassMain.QualityPaint = defaultQualityPaint 'Качество рисования
+    Private m_QualityPaint As New ClassMain.QualityPaint(Me, CompositingQuality.HighQuality, SmoothingMode.HighQuality, True) 'Качество рисования
 
     '========================================== МЕТОДЫ ========================================================
     ''' <summary>
@@ -116,20 +117,23 @@ Partial Public Class Led
         End Get
         Set(ByVal Value As ClassMain.QualityPaint)
             m_QualityPaint = Value
-            MsgBox("Настойки качества рисования сохраняется в MyResource.resx")
+            If DesignMode Then MsgBox("Настойки качества рисования сохраняется в MyResource.resx")
             Me.Refresh()
         End Set
     End Property
 
     Public Overloads Sub ResetQualityPaint()
-        m_QualityPaint = defaultQualityPaint
+        m_QualityPaint = New ClassMain.QualityPaint(Me, defaultQualityPaint.CompositingQuality, defaultQualityPaint.SmoothingMode, defaultQualityPaint.GammaCorrection)
+        Me.Refresh()
     End Sub
 
     ''' <summary>
-    ''' Returns False while the default instance is in use, so the designer omits the property.
+    ''' Returns False while the settings are the default ones, so the designer omits the property.
     ''' </summary>
     Private Function ShouldSerializeQualityPaint() As Boolean
-        Return Not m_QualityPaint.Equals(defaultQualityPaint)
+        Return Not (m_QualityPaint.CompositingQuality = defaultQualityPaint.CompositingQuality And _
+            m_QualityPaint.SmoothingMode = defaultQualityPaint.SmoothingMode And _
+            m_QualityPaint.GammaCorrection = defaultQualityPaint.GammaCorrection)
     End Function
 
     <Category("Appearance"), _

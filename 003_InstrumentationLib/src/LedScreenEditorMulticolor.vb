@@ -236,8 +236,8 @@ Public Class LedScreenEditorMulticolor
                 BtnRotation270.Enabled = EditLed
                 BtnRotation90.Enabled = EditLed
                 If EditLed Then
-                    ' Undo is possible only when the history holds more than the baseline entry.
-                    If UBound(Un) > 0 Then
+                    ' Undo is possible only when PozUm is past the baseline entry.
+                    If PozUm > 0 Then
                         BtnUndo.Enabled = True
                     Else
                         BtnUndo.Enabled = False

@@ -798,6 +798,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
             ' turn it into a Color.
             Dim c As System.Drawing.Color = System.Drawing.ColorTranslator.FromWin32(LedScreenMulticolor.GetPixel(CInt(hDC), x, y))
             g.ReleaseHdc(hDC)
+            g.Dispose()
             ' Hover stores the cell's model colour in oldColorsPoint. When it is set, it replaces
             ' the screen pixel, which may show the highlight stroke and not the LED colour.
             If EditLedScreen And (oldColorsPoint <> Nothing) Then

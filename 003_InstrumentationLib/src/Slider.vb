@@ -1345,7 +1345,7 @@ Imports System.CodeDom
 
                 zColorGradient2 = myColor2
 
-                Invalidate() 'Event Paint now!
+                Invalidate(True) 'Event Paint now!
                 Update()
 
                 'после подсветки таймер выключается
@@ -1386,7 +1386,7 @@ Imports System.CodeDom
 
                 zColorGradient2 = myColor2
 
-                Invalidate() 'Event Paint now!
+                Invalidate(True) 'Event Paint now!
                 Update()
 
                 'после возврата цвета таймер выключается

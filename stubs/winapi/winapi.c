@@ -1,9 +1,10 @@
 /*
  * Stand-in for the Windows DLLs that the project declares and that Linux lacks: urlmon
- * (URLDownloadToFileA), gdi32 (GetPixel) and user32 (GetIconInfo, CreateIconIndirect).
+ * (URLDownloadToFileA), gdi32 (GetPixel, DeleteObject) and user32 (GetIconInfo,
+ * CreateIconIndirect, DestroyIcon).
  * Mono sends those calls here through the <dllmap> entries of each assembly's .dll.config.
  * URLDownloadToFileA does the real download by handing on to libcurl. Reading the screen is a
- * renderer's work and making cursors the window system's, so the other three are plain
+ * renderer's work and making cursors the window system's, so the others are plain
  * stand-ins that let the project's code run.
  */
 #include <stdio.h>
@@ -70,4 +71,15 @@ int GetIconInfo(void *icon, ICONINFO *info)
 void *CreateIconIndirect(ICONINFO *info)
 {
     return info->hbmColor;
+}
+
+/* The bitmaps above are the icon itself, and the cursor now holds it: nothing is freed. */
+int DestroyIcon(void *icon)
+{
+    return 1;
+}
+
+int DeleteObject(void *object)
+{
+    return 1;
 }
