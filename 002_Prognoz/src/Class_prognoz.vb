@@ -137,7 +137,7 @@ Public Class Class_prognoz
                     Case Is = "6"
                         results_prognoz(i) += "Vento mais forte hoje é de OESTE."
                     Case Is = "7"
-                        results_prognoz(i) += "Vento mais forte hoje é de OESTE."
+                        results_prognoz(i) += "Vento mais forte hoje é de NORTE-OESTE."
                     Case Is = "8"
                         results_prognoz(i) += "Vento mais forte hoje é de NORTE."
                     Case Is = "10"
