@@ -961,7 +961,9 @@ Partial Public Class Gauge
         ' Fonts follow the size the control was drawn for, 150 px.
         KoefSizeFont = Me.Width / 150
 
-        create_Gauge(Me.CreateGraphics())
+        Using sizeGraphics As Graphics = Me.CreateGraphics()
+            create_Gauge(sizeGraphics)
+        End Using
     End Sub
     Private Sub Gauge_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
@@ -1047,9 +1049,10 @@ Partial Public Class Gauge
             Dim myF As Font
             myF = New Font("Arial", CSng(ScaleSizeFont * KoefSizeFont), FontStyle.Bold)
             ' Points to pixels for AddString, as in Gauge_Paint.
-            mySizeFontForPath = Me.CreateGraphics.DpiY * myF.SizeInPoints / 72
+            mySizeFontForPath = g.DpiY * myF.SizeInPoints / 72
 
             Dim ScaleArcs As New System.Drawing.Drawing2D.GraphicsPath
+            Dim tickPen As New Pen(ScaleColor, ScaleLineWidth)
 
             Dim i As Double
             Select Case ScaleStyle
@@ -1095,7 +1098,7 @@ Partial Public Class Gauge
                         iArr1(n * 2 + 1).X = CInt(Xlenght - radScaleLine2 * Math.Cos(A + n * dA))
                         iArr1(n * 2 + 1).Y = CInt(Ylenght + radScaleLine2 * Math.Sin(A + n * dA))
 
-                        g.DrawLine(New Pen(ScaleColor, ScaleLineWidth), iArr1(n * 2).X, iArr1(n * 2).Y, iArr1(n * 2 + 1).X, iArr1(n * 2 + 1).Y)
+                        g.DrawLine(tickPen, iArr1(n * 2).X, iArr1(n * 2).Y, iArr1(n * 2 + 1).X, iArr1(n * 2 + 1).Y)
                     Next
 
                     g.DrawPath(New Pen(ScaleColor, ScaleArcWidth), ScaleArcs)
@@ -1192,7 +1195,7 @@ Partial Public Class Gauge
                         iArr1(j2 * 2).Y = CInt(Ylenght + radScaleLine * Math.Sin(A + j2 * dA))
                         iArr1(j2 * 2 + 1).X = CInt(Xlenght - radScaleLine2 * Math.Cos(A + j2 * dA))
                         iArr1(j2 * 2 + 1).Y = CInt(Ylenght + radScaleLine2 * Math.Sin(A + j2 * dA))
-                        g.DrawLine(New Pen(ScaleColor, ScaleLineWidth), iArr1(j2 * 2).X, iArr1(j2 * 2).Y, iArr1(j2 * 2 + 1).X, iArr1(j2 * 2 + 1).Y)
+                        g.DrawLine(tickPen, iArr1(j2 * 2).X, iArr1(j2 * 2).Y, iArr1(j2 * 2 + 1).X, iArr1(j2 * 2 + 1).Y)
                     Next
 
                     g.DrawPath(New Pen(ScaleColor, ScaleArcWidth), ScaleArcs)
@@ -1275,6 +1278,7 @@ Partial Public Class Gauge
                         Next
                     End If
             End Select
+            tickPen.Dispose()
         Catch ex As System.Exception
         End Try
     End Sub

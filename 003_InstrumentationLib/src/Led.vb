@@ -357,6 +357,7 @@ Partial Public Class Led
         Dim colors() As Color = {Color.FromArgb(Bright, m_ColorOut.R, m_ColorOut.G, m_ColorOut.B)}
         pgb.SurroundColors = colors
         g.FillPath(pgb, ae)
+        pgb.Dispose() : ae.Dispose()
 
         'ОТРИСОВКА ВНЕШНЕЙ КОЛЬЦЕВОЙ ГРАНИЦЫ
         If bw1 > 0 Then
@@ -371,6 +372,7 @@ Partial Public Class Led
             Dim sj As New LinearGradientBrush(New Point(0, 0), New Point(mywidth, myheight), Border1Color1, Border1Color2)       ' set colors
             sj.GammaCorrection = QualityPaint.GammaCorrection
             g.FillPath(sj, Brd1)
+            sj.Dispose() : Brd1.Dispose()
         End If
 
         'ОТРИСОВКА ВНУТРЕННЕЙ КОЛЬЦЕВОЙ ГРАНИЦЫ
@@ -384,6 +386,7 @@ Partial Public Class Led
             Dim jc As New LinearGradientBrush(New Point(bw2, bw2), New Point(bw2 + (mywidth - bw2 * 2), bw2 + (myheight - bw2 * 2)), Border2Color1, Border2Color2)       ' set colors
             jc.GammaCorrection = QualityPaint.GammaCorrection
             g.FillPath(jc, Brd2)
+            jc.Dispose() : Brd2.Dispose()
         End If
         'ОТРИСОВКА ТЕКСТА
         If Led.MyPassword <> Password Then
@@ -429,6 +432,7 @@ Partial Public Class Led
             ' colour is painted.
             ColorOut = testcolordialog1.Color
         End If
+        testcolordialog1.Dispose()
     End Sub
 
     Private Sub Led_Resize(ByVal e As Object, ByVal g As System.EventArgs) Handles Me.Resize
@@ -442,6 +446,9 @@ Partial Public Class Led
         gp.AddEllipse(Me.ClientRectangle)
         ' Clipping to the ellipse makes the corners outside the circle transparent and ignore
         ' clicks.
+        Dim oldRegion As Region = Me.Region
         Me.Region = New Region(gp)
+        gp.Dispose()
+        If oldRegion IsNot Nothing Then oldRegion.Dispose()
     End Sub
 End Class

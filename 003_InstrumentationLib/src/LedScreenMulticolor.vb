@@ -714,7 +714,9 @@ Public Property BackColorLedScreen() As System.Drawing.Color
                         Dim wg As Drawing2D.GraphicsPath = New System.Drawing.Drawing2D.GraphicsPath
                         wg.AddEllipse(New System.Drawing.RectangleF((colorsActiveEdit(i, j).X - rX / 2), (colorsActiveEdit(i, j).Y - rY / 2), rX, rY))
                         Dim Region As System.Drawing.Region = New System.Drawing.Region(wg)
-                        If Region.IsVisible(x, y) Then
+                        Dim inside As Boolean = Region.IsVisible(x, y)
+                        Region.Dispose()
+                        If inside Then
                             editActiveColorPaint = True
                             oldColorsPoint = colorsPoint(i, j)
                             If myGraphicsPath IsNot Nothing Then
@@ -776,6 +778,8 @@ Public Property BackColorLedScreen() As System.Drawing.Color
                                 ' stays within the LED outline.
                                 g.DrawEllipse(pn, New System.Drawing.RectangleF(CSng(colorsActiveEdit(i, j).X - rX / 2 + _lightLedWidthPen / 2), CSng(colorsActiveEdit(i, j).Y - rY / 2 + _lightLedWidthPen / 2), CSng(rX - _lightLedWidthPen), CSng(rY - _lightLedWidthPen)))
                             End If
+                            pn.Dispose()
+                            g.Dispose()
                             Exit For
                         End If
                     End If
@@ -860,7 +864,9 @@ Public Property BackColorLedScreen() As System.Drawing.Color
                         Dim wg As Drawing2D.GraphicsPath = New System.Drawing.Drawing2D.GraphicsPath
                         wg.AddEllipse(New System.Drawing.RectangleF(CSng(colorsActiveEdit(i, j).X - rX / 2), CSng(colorsActiveEdit(i, j).Y - rY / 2), CSng(rX), CSng(rY)))
                         Dim Region As System.Drawing.Region = New System.Drawing.Region(wg)
-                        If Region.IsVisible(x, y) Then
+                        Dim inside As Boolean = Region.IsVisible(x, y)
+                        Region.Dispose()
+                        If inside Then
                             If Not colorsPoint(i, j) = _activeColorPaint Then
                                 colorsPoint(i, j) = _activeColorPaint
                                 ' Every edit writes colorsPoint and then goes through the
@@ -975,7 +981,9 @@ Public Property BackColorLedScreen() As System.Drawing.Color
                     Dim wg As Drawing2D.GraphicsPath = New System.Drawing.Drawing2D.GraphicsPath
                     wg.AddEllipse(New System.Drawing.RectangleF(CSng(colorsActiveEdit(i, j).X - rX / 2), CSng(colorsActiveEdit(i, j).Y - rY / 2), CSng(rX), CSng(rY)))
                     Dim Region As System.Drawing.Region = New System.Drawing.Region(wg)
-                    If Region.IsVisible(x, y) Then
+                    Dim inside As Boolean = Region.IsVisible(x, y)
+                    Region.Dispose()
+                    If inside Then
                         editActiveColorPaint = True
                         ret.IndexI = i
                         ret.IndexJ = j

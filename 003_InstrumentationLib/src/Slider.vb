@@ -216,6 +216,8 @@ Imports System.CodeDom
                 ElseIf vNewValue < prMinValue Then
                     vNewValue = prMinValue
                 End If
+                ' A value clamped back to the current one is no change either.
+                If prValue = vNewValue Then Exit Property
                 prValue = vNewValue 'присвоение переменной значения свойства 
                 ' During a drag the knob already follows the pointer. Repositioning it here would
                 ' snap it to the rounded value's spot and fight the drag.
@@ -1040,7 +1042,9 @@ Imports System.CodeDom
         myGraphicsPath1.CloseFigure()
 
         'включаем кружочек 
+        Dim oldRegion As Region = Regulator.Region
         Regulator.Region = New Region(myGraphicsPath1)
+        If oldRegion IsNot Nothing Then oldRegion.Dispose()
 
         ' Highlight is set by MouseHover, so the backlight appears after the hover delay rather
         ' than on entry, and it ends on MouseLeave.

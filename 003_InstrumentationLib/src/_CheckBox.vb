@@ -622,7 +622,7 @@ Partial Public Class _CheckBox
                     ptmMarkerCircle = New System.Drawing.Drawing2D.PathGradientBrush(pthMarker)
                     ' Moves the bright centre towards the upper left. For 100x100 it lands at
                     ' (41.875, 41.875), since 22.5 + 77.5/4 = 41.875.
-                    ptmMarkerCircle.CenterPoint = New PointF(markerotstup_w + (Me.Width - markerotstup_w) / 4, markerotstup_h + (Me.Width - markerotstup_h) / 4)
+                    ptmMarkerCircle.CenterPoint = New PointF(markerotstup_w + (Me.Width - markerotstup_w) / 4, markerotstup_h + (Me.Height - markerotstup_h) / 4)
             End Select
             ' ptmMarkerCircle is created only in the circle case above, and it is used only in the
             ' circle cases below, which test the same m_MarkerStyle.
