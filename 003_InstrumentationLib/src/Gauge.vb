@@ -1516,8 +1516,8 @@ Partial Public Class Gauge
 
     Private Sub ValueToAngle()
         ' Inverse of the mapping in MovePosition, ScaleReverse included. Value 50 on a 0..100 scale
-        ' with AngleRotateStart 45 gives 50 * 270 / 100 + 45 = 180. When ScaleMax equals ScaleMin the divisor is zero,
-        ' and CInt of the resulting NaN or infinity throws OverflowException.
+        ' with AngleRotateStart 45 gives 50 * 270 / 100 + 45 = 180. When ScaleMax equals ScaleMin
+        ' the divisor is zero, and CInt of the resulting NaN or infinity throws OverflowException.
         CurrentAngle = CInt(If(ScaleReverse, ScaleMax - _value, _value - ScaleMin) * (360 - AngleRotateStart * 2) / Math.Abs(ScaleMax - ScaleMin) + AngleRotateStart)
     End Sub
 

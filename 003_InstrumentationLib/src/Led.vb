@@ -72,7 +72,7 @@ Partial Public Class Led
     ''' defaultQualityPaint as it is. ShouldSerializeQualityPaint compares the settings with it,
     ''' so only changed settings are written by the designer.
     ''' </summary>
-    Private m_QualityPaint As New ClassMain.QualityPaint(Me, CompositingQuality.HighQuality, SmoothingMode.HighQuality, True) 'Качество рисования
+    Private m_QualityPaint As New ClassMain.QualityPaint(Me, defaultQualityPaint.CompositingQuality, defaultQualityPaint.SmoothingMode, defaultQualityPaint.GammaCorrection) 'Качество рисования
 
     '========================================== МЕТОДЫ ========================================================
     ''' <summary>

@@ -23,8 +23,9 @@ Friend Module EnumExtensions
         Public Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal culture As CultureInfo, ByVal value As Object, ByVal destType As Type) As Object
 
             ' A value with no member of its own, such as a combination, has no field to read.
-            If [Enum].GetName(myEnumType, value) Is Nothing Then Return value.ToString()
-            Dim fi As FieldInfo = myEnumType.GetField([Enum].GetName(myEnumType, value))
+            Dim name As String = [Enum].GetName(myEnumType, value)
+            If name Is Nothing Then Return value.ToString()
+            Dim fi As FieldInfo = myEnumType.GetField(name)
             Dim dna As DescriptionAttribute = _
          CType(Attribute.GetCustomAttribute(fi, GetType(DescriptionAttribute)), DescriptionAttribute)
 
