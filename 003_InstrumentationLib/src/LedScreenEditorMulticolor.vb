@@ -55,7 +55,7 @@ Public Class LedScreenEditorMulticolor
             ' Cleared first so that a failed search leaves the editor unbound and disabled.
             myLedScreen = Nothing
             If _myLedscreenName <> "Нет" Then
-                Dim flag As Boolean = False
+                Dim found As Boolean = False
                 For Each ctrl As Control In Me.ParentForm.Controls
                     If TypeOf ctrl Is InstrumentationLib.LedScreenMulticolor Then
                         If ctrl.Name = _myLedscreenName Then
@@ -64,17 +64,17 @@ Public Class LedScreenEditorMulticolor
                     ElseIf TypeOf ctrl Is ToolStripContainer Then
                         Dim tsContainer As ToolStripContainer = ctrl
                         For Each ctrl2 As Control In tsContainer.ContentPanel.Controls
-                            LedScreenLoad(ctrl2, flag)
-                            If flag Then
+                            LedScreenLoad(ctrl2, found)
+                            If found Then
                                 Exit For
                             End If
                         Next
                     ElseIf ctrl.Controls.Count > 0 Then
-                        LedScreenLoad(ctrl, flag)
+                        LedScreenLoad(ctrl, found)
                     End If
-                    ' flag is set by the recursive search once the screen is found, which ends the
+                    ' found is set by the recursive search once the screen turns up, which ends the
                     ' scan of the remaining form controls.
-                    If flag Then
+                    If found Then
                         Exit For
                     End If
                 Next
@@ -89,20 +89,20 @@ Public Class LedScreenEditorMulticolor
     End Sub
 
     ''' <summary>
-    ''' Depth-first search of the child controls. flag is ByRef, so a match found deep in the tree
-    ''' is seen by the callers. Once flag is True, further calls do nothing.
+    ''' Depth-first search of the child controls. found is ByRef, so a match found deep in the tree
+    ''' is seen by the callers. Once found is True, further calls do nothing.
     ''' </summary>
-    Private Sub LedScreenLoad(ByVal ctrl As Control, ByRef flag As Boolean)
-        If flag = False Then
+    Private Sub LedScreenLoad(ByVal ctrl As Control, ByRef found As Boolean)
+        If found = False Then
             For Each ctrl2 As Control In ctrl.Controls
                 If TypeOf ctrl2 Is InstrumentationLib.LedScreenMulticolor Then
                     If ctrl2.Name = _myLedscreenName Then
                         LedScreenLoad(ctrl2)
-                        flag = True
+                        found = True
                         Return
                     End If
                 ElseIf ctrl2.Controls.Count > 0 Then
-                    LedScreenLoad(ctrl2, flag)
+                    LedScreenLoad(ctrl2, found)
                 End If
 
             Next
