@@ -799,17 +799,17 @@ Imports System.CodeDom
     Dim zCountStep As Integer = 0
 
     'приращение цвета за один шаг подсветки
-    Dim best1 As Double = (Int(prColorGradient1.R) - Int(prLightColor1.R)) / prCountStepLight
+    Dim StepPlusR As Double = (Int(prColorGradient1.R) - Int(prLightColor1.R)) / prCountStepLight
     ''' <summary>
     ''' These initializers, like those of zColorGradient1, zColorGradient2 and the light colors,
     ''' read fields declared above them. Field initializers run in declaration order, so a field
     ''' moved below its reader would be read at its default value.
     ''' </summary>
-    Dim best2 As Double = (Int(prColorGradient1.G) - Int(prLightColor1.G)) / prCountStepLight
-    Dim best3 As Double = (Int(prColorGradient1.B) - Int(prLightColor1.B)) / prCountStepLight
-    Dim best4 As Double = (Int(prColorGradient2.R) - Int(prLightColor2.R)) / prCountStepLight
-    Dim best5 As Double = (Int(prColorGradient2.G) - Int(prLightColor2.G)) / prCountStepLight
-    Dim best6 As Double = (Int(prColorGradient2.B) - Int(prLightColor2.B)) / prCountStepLight
+    Dim StepPlusG As Double = (Int(prColorGradient1.G) - Int(prLightColor1.G)) / prCountStepLight
+    Dim StepPlusB As Double = (Int(prColorGradient1.B) - Int(prLightColor1.B)) / prCountStepLight
+    Dim StepPlusR2 As Double = (Int(prColorGradient2.R) - Int(prLightColor2.R)) / prCountStepLight
+    Dim StepPlusG2 As Double = (Int(prColorGradient2.G) - Int(prLightColor2.G)) / prCountStepLight
+    Dim StepPlusB2 As Double = (Int(prColorGradient2.B) - Int(prLightColor2.B)) / prCountStepLight
 
     'Ползунок-------------------------------------------------------------------------------
 
@@ -1333,17 +1333,17 @@ Imports System.CodeDom
 
                 zCountStep += 1
 
-                r1 = Int(prColorGradient1.R) - best1 * zCountStep
-                g1 = Int(prColorGradient1.G) - best2 * zCountStep
-                b1 = Int(prColorGradient1.B) - best3 * zCountStep
+                r1 = Int(prColorGradient1.R) - StepPlusR * zCountStep
+                g1 = Int(prColorGradient1.G) - StepPlusG * zCountStep
+                b1 = Int(prColorGradient1.B) - StepPlusB * zCountStep
 
                 Dim myColor1 As Color = Color.FromArgb(CInt(r1), CInt(g1), CInt(b1))
 
                 zColorGradient1 = myColor1
 
-                r2 = Int(prColorGradient2.R) - best4 * zCountStep
-                g2 = Int(prColorGradient2.G) - best5 * zCountStep
-                b2 = Int(prColorGradient2.B) - best6 * zCountStep
+                r2 = Int(prColorGradient2.R) - StepPlusR2 * zCountStep
+                g2 = Int(prColorGradient2.G) - StepPlusG2 * zCountStep
+                b2 = Int(prColorGradient2.B) - StepPlusB2 * zCountStep
 
                 Dim myColor2 As Color = Color.FromArgb(CInt(r2), CInt(g2), CInt(b2))
 
@@ -1370,21 +1370,21 @@ Imports System.CodeDom
 
                 zCountStep -= 1
 
-                ' Produces the same shade as the up branch, since LightColor + best *
-                ' (CountStepLight - step) equals GradientColor - best * step. Both directions
+                ' Produces the same shade as the up branch, since LightColor + StepPlus *
+                ' (CountStepLight - step) equals GradientColor - StepPlus * step. Both directions
                 ' share zCountStep, so reversing mid-fade continues from the current shade without
                 ' a jump.
-                r1 = Int(prLightColor1.R) + best1 * (prCountStepLight - zCountStep)
-                g1 = Int(prLightColor1.G) + best2 * (prCountStepLight - zCountStep)
-                b1 = Int(prLightColor1.B) + best3 * (prCountStepLight - zCountStep)
+                r1 = Int(prLightColor1.R) + StepPlusR * (prCountStepLight - zCountStep)
+                g1 = Int(prLightColor1.G) + StepPlusG * (prCountStepLight - zCountStep)
+                b1 = Int(prLightColor1.B) + StepPlusB * (prCountStepLight - zCountStep)
 
                 Dim myColor1 As Color = Color.FromArgb(CInt(r1), CInt(g1), CInt(b1))
 
                 zColorGradient1 = myColor1
 
-                r2 = Int(prLightColor2.R) + best4 * (prCountStepLight - zCountStep)
-                g2 = Int(prLightColor2.G) + best5 * (prCountStepLight - zCountStep)
-                b2 = Int(prLightColor2.B) + best6 * (prCountStepLight - zCountStep)
+                r2 = Int(prLightColor2.R) + StepPlusR2 * (prCountStepLight - zCountStep)
+                g2 = Int(prLightColor2.G) + StepPlusG2 * (prCountStepLight - zCountStep)
+                b2 = Int(prLightColor2.B) + StepPlusB2 * (prCountStepLight - zCountStep)
 
                 Dim myColor2 As Color = Color.FromArgb(CInt(r2), CInt(g2), CInt(b2))
 
@@ -1441,12 +1441,12 @@ Imports System.CodeDom
         ' give (0 - 245) / 25 = -9.8. Each up step therefore adds 9.8, and step 25 reaches 245.
         ' These must be recomputed whenever a base color, a light color or CountStepLight changes,
         ' and CountStepLight has to be above zero.
-        best1 = (Int(prColorGradient1.R) - Int(prLightColor1.R)) / prCountStepLight
-        best2 = (Int(prColorGradient1.G) - Int(prLightColor1.G)) / prCountStepLight
-        best3 = (Int(prColorGradient1.B) - Int(prLightColor1.B)) / prCountStepLight
-        best4 = (Int(prColorGradient2.R) - Int(prLightColor2.R)) / prCountStepLight
-        best5 = (Int(prColorGradient2.G) - Int(prLightColor2.G)) / prCountStepLight
-        best6 = (Int(prColorGradient2.B) - Int(prLightColor2.B)) / prCountStepLight
+        StepPlusR = (Int(prColorGradient1.R) - Int(prLightColor1.R)) / prCountStepLight
+        StepPlusG = (Int(prColorGradient1.G) - Int(prLightColor1.G)) / prCountStepLight
+        StepPlusB = (Int(prColorGradient1.B) - Int(prLightColor1.B)) / prCountStepLight
+        StepPlusR2 = (Int(prColorGradient2.R) - Int(prLightColor2.R)) / prCountStepLight
+        StepPlusG2 = (Int(prColorGradient2.G) - Int(prLightColor2.G)) / prCountStepLight
+        StepPlusB2 = (Int(prColorGradient2.B) - Int(prLightColor2.B)) / prCountStepLight
 
     End Sub
 
