@@ -1054,14 +1054,14 @@ Public Property BackColorLedScreen() As System.Drawing.Color
     ''' 15 would swap every pair back.
     ''' </summary>
     Public Sub reflectHorizontalAxis()
-        Dim c As Object = Nothing
+        Dim c As System.Drawing.Color
         Dim j As Integer = 0
         Do While (j <= 7)
             Dim i As Integer = 0
             Do While (i <= 15)
                 c = colorsPoint(i, j)
                 colorsPoint(i, j) = colorsPoint(i, 15 - j)
-                colorsPoint(i, 15 - j) = CType(c, System.Drawing.Color)
+                colorsPoint(i, 15 - j) = c
                 i = (i + 1)
             Loop
             j = j + 1
@@ -1076,7 +1076,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
     ''' each pair swaps once.
     ''' </summary>
     Public Sub reflectVerticalAxis()
-        Dim c As Object = Nothing
+        Dim c As System.Drawing.Color
 
         Dim i As Integer = 0
         Do While (i <= 7)
@@ -1084,7 +1084,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
             Do While (j <= 15)
                 c = colorsPoint(i, j)
                 colorsPoint(i, j) = colorsPoint(15 - i, j)
-                colorsPoint(15 - i, j) = CType(c, System.Drawing.Color)
+                colorsPoint(15 - i, j) = c
                 j = (j + 1)
             Loop
             i = i + 1
@@ -1100,7 +1100,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
     ''' cells on the anti-diagonal stay put.
     ''' </summary>
     Public Sub reflectDiagonal2Axis()
-        Dim c As Object = Nothing
+        Dim c As System.Drawing.Color
         Dim lastJ As Integer = 14
         Dim i As Integer = 0
         Do While (i <= 14)
@@ -1108,7 +1108,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
             Do While (j <= 15)
                 c = colorsPoint(j, i)
                 colorsPoint(j, i) = colorsPoint(15 - i, 15 - j)
-                colorsPoint(15 - i, 15 - j) = CType(c, System.Drawing.Color)
+                colorsPoint(15 - i, 15 - j) = c
                 If j = lastJ Then Exit Do
 
                 j = j + 1
@@ -1122,7 +1122,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
     End Sub
 
     Public Sub reflectDiagonal1Axis()
-        Dim c As Object = Nothing
+        Dim c As System.Drawing.Color
         Dim j As Integer = 0
         Do While (j <= 15)
             Dim i As Integer = 1
@@ -1133,7 +1133,7 @@ Public Property BackColorLedScreen() As System.Drawing.Color
 
                 c = colorsPoint(i, j)
                 colorsPoint(i, j) = colorsPoint(j, i)
-                colorsPoint(j, i) = CType(c, System.Drawing.Color)
+                colorsPoint(j, i) = c
 
                 i = i + 1
             Loop
