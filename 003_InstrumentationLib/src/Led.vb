@@ -419,23 +419,23 @@ Partial Public Class Led
     ''' Изменение цвета внешнего кольца
     ''' click
     ''' </summary>
+    ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    ''' <param name="g"></param>
     ''' <remarks></remarks>
-    Private Sub TestLed_MouseClick(ByVal e As Object, ByVal g As System.EventArgs) Handles Me.Click
-        Dim testcolordialog1 As New ColorDialog()
+    Private Sub Led_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+        Dim dialog As New ColorDialog()
         ' Sets the initial color select to the current outer color.
-        testcolordialog1.Color = m_ColorOut
+        dialog.Color = m_ColorOut
         ' Update the outer color if the user clicks OK 
-        If testcolordialog1.ShowDialog() = DialogResult.OK Then
+        If dialog.ShowDialog() = DialogResult.OK Then
             ' Assigning through the property, not the field, triggers Invalidate so the new
             ' colour is painted.
-            ColorOut = testcolordialog1.Color
+            ColorOut = dialog.Color
         End If
-        testcolordialog1.Dispose()
+        dialog.Dispose()
     End Sub
 
-    Private Sub Led_Resize(ByVal e As Object, ByVal g As System.EventArgs) Handles Me.Resize
+    Private Sub Led_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Recalculate zoom (= size ratio)
         zoom = CDbl(Math.Min(Me.ClientRectangle.Width, Me.ClientRectangle.Height)) / CDbl(Math.Min(SizeWidth, SizeHeight))
         ' Pixel border widths follow the size. For example, zoom 2 turns a design width of 2
