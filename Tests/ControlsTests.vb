@@ -1,7 +1,7 @@
 Imports InstrumentationLib
 
 ''' <summary>
-''' The Slider (S1), the Led (L1), QualityPaint from text (L3) and the _CheckBox (C1) on a form.
+''' The Slider, the Led, QualityPaint from text and the _CheckBox on a form.
 ''' None sets a matching Password: the licence marks stay.
 ''' </summary>
 Public Class ControlsTests

@@ -2,8 +2,8 @@ Imports System.ComponentModel.Design
 Imports InstrumentationLib
 
 ''' <summary>
-''' The design-time parts in a designer host: the Led's smart-tag list (L2), the LedScreenName
-''' list (D3) and LightLedType's description converter (D4).
+''' The design-time parts in a designer host: the Led's smart-tag list, the LedScreenName list and
+''' LightLedType's description converter.
 ''' </summary>
 Public Class DesignerTests
     <Fact>

@@ -22,7 +22,7 @@ Public NotInheritable Class StandInServerFixture
 End Class
 
 ''' <summary>
-''' Class_prognoz (P1, P2) and Class_many (M1, M2) as the examples use them.
+''' Class_prognoz and Class_many as the examples use them.
 ''' </summary>
 Public Class DownloadTests
     Implements IClassFixture(Of StandInServerFixture)

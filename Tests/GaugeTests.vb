@@ -1,7 +1,7 @@
 Imports InstrumentationLib
 
 ''' <summary>
-''' The Gauge (G1) on a form. Its knob box is measured at run time, since the window system may
+''' The Gauge on a form. Its knob box is measured at run time, since the window system may
 ''' scale it; straight above the knob's centre is half a turn from the bottom, value 50.
 ''' </summary>
 Public Class GaugeTests

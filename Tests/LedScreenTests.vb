@@ -1,7 +1,7 @@
 Imports InstrumentationLib
 
 ''' <summary>
-''' The LED screen (D1), its editor (D2) and the cursors (K1), on a form as a program joins them.
+''' The LED screen, its editor and the cursors, on a form as a program joins them.
 ''' The screen is 161 px square, so each cell is 10 px and cell (i, j) centres at (10j+5, 10i+5).
 ''' </summary>
 Public Class LedScreenTests
